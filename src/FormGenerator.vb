@@ -140,6 +140,26 @@ Public Class FormGenerator
 
     End Sub
 
+    Private Sub butConfirmPage_Click(ByVal sender As Object, _
+                                     ByVal e As System.EventArgs)
+        Dim dlg As New OpenFileDialog()
+        dlg.Title = "Choose the confirmation page"
+        dlg.InitialDirectory = System.IO.Path.GetDirectoryName(m_kernel.GetCurrentPageFilename())
+        If dlg.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
+            Me.txtConfirmation.Text = dlg.FileName
+        End If
+    End Sub
+
+    Private Sub butUrlConfirmation_Click(ByVal sender As Object, _
+                                         ByVal e As System.EventArgs)
+        ' InputBox answers "" on Cancel, which leaves the confirmation page as it was.
+        Dim url As String = InputBox("URL of the confirmation page:", "Confirmation page", _
+                                     Me.txtConfirmation.Text)
+        If url <> "" Then
+            Me.txtConfirmation.Text = url
+        End If
+    End Sub
+
     Private Function BuildBody() As String
         Dim strbody As String
         Dim Manager As KernManage.CKernelManage = _
