@@ -1,7 +1,7 @@
 ''' <summary>
 ''' Drives FormGenerator on the example's site. The dialogs that it opens are answered from a timer:
-''' each answer types its text (if any) into the dialog's first ComboBox or TextBox, then clicks
-''' its button (the file name of a file dialog is its editable ComboBox).
+''' each answer types its text (if any) into the dialog's TextBox or editable ComboBox (a file
+''' dialog's file name), then clicks its button.
 ''' </summary>
 Public Class FormGeneratorTests
     Implements IDisposable
