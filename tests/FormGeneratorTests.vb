@@ -53,6 +53,7 @@ Public Class FormGeneratorTests
             If ticks > 100 AndAlso top IsNot m_gen Then
                 fault = "no answer after 10 s to " & top.GetType().Name
                 top.Close()
+                Return
             End If
             If top Is m_gen OrElse top Is last OrElse Not top.Visible OrElse pending.Count = 0 Then Return
             last = top
