@@ -57,81 +57,90 @@ Public Class FormGenerator
         fd = FreeFile()
         ' OpenMode.Output truncates an existing file, so generating again replaces the whole page.
         FileOpen(fd, dlg.FileName, OpenMode.Output, OpenAccess.Write, OpenShare.LockWrite)
-        Print(fd, "<?php" & vbCrLf)
-        'Check if captcha use. If yes find the field captcha
-        Dim objn As String = m_form.ObjectName
-        Dim ocaptcha As OBJFField = Nothing
-        Dim LstObj() As String
-        m_kernel.GetListObjectName(LstObj)
-        Dim o As LMHypKernelWrp10.CLMObject
-        ' Only the first captcha field owned by this form is used. Captchas belonging to other
-        ' forms are ignored.
-        For Each o_s As String In LstObj
-            m_kernel.GetObjectFromName(o_s, o)
-            If o.dllname = "LMFFIELD.DLL" Then
-                Dim Manager As KernManage.CKernelManage = _
-                        New KernManage.CKernelManage()
-                Dim f As OBJFField = CType( _
-                             Manager.GetManageObjectFromName(m_kernel, o_s), OBJFField)
-                If f IsNot Nothing Then
-                    If f.m_type = OBJFField.EFormType.FM_CAPTCHA And _
-                        f.m_OwnerForm = m_form.ObjectName Then
-                        'ok == a captcha for form
-                        ocaptcha = f
-                        Exit For
+        Try
+            Print(fd, "<?php" & vbCrLf)
+            'Check if captcha use. If yes find the field captcha
+            Dim objn As String = m_form.ObjectName
+            Dim ocaptcha As OBJFField = Nothing
+            Dim LstObj() As String
+            m_kernel.GetListObjectName(LstObj)
+            Dim o As LMHypKernelWrp10.CLMObject
+            ' Only the first captcha field owned by this form is used. Captchas belonging to other
+            ' forms are ignored.
+            For Each o_s As String In LstObj
+                m_kernel.GetObjectFromName(o_s, o)
+                If o.dllname = "LMFFIELD.DLL" Then
+                    Dim Manager As KernManage.CKernelManage = _
+                            New KernManage.CKernelManage()
+                    Dim f As OBJFField = CType( _
+                                 Manager.GetManageObjectFromName(m_kernel, o_s), OBJFField)
+                    If f IsNot Nothing Then
+                        If f.m_type = OBJFField.EFormType.FM_CAPTCHA And _
+                            f.m_OwnerForm = m_form.ObjectName Then
+                            'ok == a captcha for form
+                            ocaptcha = f
+                            Exit For
+                        End If
                     End If
                 End If
+            Next
+            If ocaptcha IsNot Nothing Then
+                Print(fd, "    require_once('recaptchalib.php');" & vbCrLf)
+                ' The private key is written into the page as a PHP string literal.
+                Print(fd, "    $resp = recaptcha_check_answer (""" & ocaptcha.m_privatekey & """," & vbCrLf)
+                Print(fd, "                                    $_SERVER[""REMOTE_ADDR""]," & vbCrLf)
+                Print(fd, "                                    $_POST[""recaptcha_challenge_field""]," & vbCrLf)
+                Print(fd, "                                    $_POST[""recaptcha_response_field""]);" & vbCrLf)
+                Print(fd, "    if (!$resp->is_valid) {" & vbCrLf)
+                ' SQLIfy escapes single quotes for the JavaScript alert string inside the echoed
+                ' markup, and double quotes for the PHP string.
+                Print(fd, "        echo ""<script type='text/javascript'>alert('" + SQLIfy(Me.txtErrorMsg.Text) + "');window.history.back();</script>"";" & vbCrLf)
+                Print(fd, "        exit;" & vbCrLf)
+                Print(fd, "    }" & vbCrLf & vbCrLf)
             End If
-        Next
-        If ocaptcha IsNot Nothing Then
-            Print(fd, "    require_once('recaptchalib.php');" & vbCrLf)
-            ' The private key is written into the page as a PHP string literal.
-            Print(fd, "    $resp = recaptcha_check_answer (""" & ocaptcha.m_privatekey & """," & vbCrLf)
-            Print(fd, "                                    $_SERVER[""REMOTE_ADDR""]," & vbCrLf)
-            Print(fd, "                                    $_POST[""recaptcha_challenge_field""]," & vbCrLf)
-            Print(fd, "                                    $_POST[""recaptcha_response_field""]);" & vbCrLf)
-            Print(fd, "    if (!$resp->is_valid) {" & vbCrLf)
-            ' SQLIfy escapes single quotes for the JavaScript alert string inside the echoed
-            ' markup.
-            Print(fd, "        echo ""<script type='text/javascript'>alert('" + SQLIfy(Me.txtErrorMsg.Text) + "');window.history.back();</script>"";" & vbCrLf)
-            Print(fd, "        exit;" & vbCrLf)
-            Print(fd, "    }" & vbCrLf & vbCrLf)
-        End If
-        ' The MIME boundary is built freshly on each request from md5 of uniqid.
-        Print(fd, "    $strSid = md5(uniqid(time()));" & vbCrLf)
-        Print(fd, "    $strHeader  = ""From: " & Me.txtEmail.Text & "\n"";" & vbCrLf)
-        Print(fd, "    $strHeader .= ""MIME-Version: 1.0\n"";" & vbCrLf)
-        Print(fd, "    $strHeader .= ""Content-Type: multipart/mixed; boundary=\"""" . $strSid . ""\""\n\n"";" & vbCrLf)
-        Print(fd, "    $strHeader .= ""This is a multi-part message in MIME format.\n"";" & vbCrLf)
-        Print(fd, "    $strHeader .= ""--"" . $strSid . ""\n"";" & vbCrLf)
-        Print(fd, "    $strHeader .= ""Content-type: text/html; charset=utf-8\n"";" & vbCrLf)
-        Print(fd, "    $strHeader .= ""Content-Transfer-Encoding: 7bit\n\n"";" & vbCrLf)
+            ' The MIME boundary is built freshly on each request from md5 of uniqid.
+            Print(fd, "    $strSid = md5(uniqid(time()));" & vbCrLf)
+            Print(fd, "    $strHeader  = ""From: " & Me.txtEmail.Text & "\n"";" & vbCrLf)
+            Print(fd, "    $strHeader .= ""MIME-Version: 1.0\n"";" & vbCrLf)
+            Print(fd, "    $strHeader .= ""Content-Type: multipart/mixed; boundary=\"""" . $strSid . ""\""\n\n"";" & vbCrLf)
+            Print(fd, "    $strHeader .= ""This is a multi-part message in MIME format.\n"";" & vbCrLf)
+            Print(fd, "    $strHeader .= ""--"" . $strSid . ""\n"";" & vbCrLf)
+            Print(fd, "    $strHeader .= ""Content-type: text/html; charset=utf-8\n"";" & vbCrLf)
+            Print(fd, "    $strHeader .= ""Content-Transfer-Encoding: 7bit\n\n"";" & vbCrLf)
 
-        ' Must come after the text/html part headers, because BuildBody appends the field lines to
-        ' that part first and then the attachment parts.
-        Print(fd, BuildBody())
+            ' Must come after the text/html part headers, because BuildBody appends the field lines to
+            ' that part first and then the attachment parts.
+            Print(fd, BuildBody())
 
-        ' The message argument is null, so the whole MIME message travels in $strHeader.
-        Print(fd, "    mail(""" + Me.txtEmail.Text + """, """ + _
-              SQLIfy(Me.txtSubject.Text) + """, null, $strHeader);" & vbCrLf)
+            ' The message argument is null, so the whole MIME message travels in $strHeader. Only the
+            ' subject's double quotes are escaped, as it is a plain PHP string.
+            Print(fd, "    mail(""" + Me.txtEmail.Text + """, """ + _
+                  Me.txtSubject.Text.Replace("""", "\""") + """, null, $strHeader);" & vbCrLf)
 
-        Dim coname As String
-        ' The confirmation page name is mapped to its exported file name, then to a path relative
-        ' to the Web folder for the Location header.
-        m_kernel.GetExportName(Me.txtConfirmation.Text, coname)
-        Dim relpath As String = m_kernel.FileToRelatifPathWeb(coname)
+            Dim coname As String
+            ' The confirmation page name is mapped to its exported file name, then to a path relative
+            ' to the Web folder for the Location header. Such a path (a URL stays as it is) goes up
+            ' with "../" from each folder that holds the reception page under the Web folder.
+            m_kernel.GetExportName(Me.txtConfirmation.Text, coname)
+            Dim relpath As String = m_kernel.FileToRelatifPathWeb(coname)
+            If relpath <> coname Then
+                relpath = String.Concat(Enumerable.Repeat("../", _
+                          m_kernel.FileToRelatifPathWeb(dlg.FileName).Split("/"c).Length - 1)) & relpath
+            End If
 
-        Print(fd, "    header(""Location: " & relpath & """);" & vbCrLf)
-        Print(fd, "    exit;" & vbCrLf)
-        Print(fd, "?>" & vbCrLf)
-        FileClose(fd)
+            Print(fd, "    header(""Location: " & relpath & """);" & vbCrLf)
+            Print(fd, "    exit;" & vbCrLf)
+            Print(fd, "?>" & vbCrLf)
+        Finally
+            FileClose(fd)
+        End Try
 
         System.Diagnostics.Process.Start("c:\windows\notepad.exe", dlg.FileName, _
                                          "", Nothing, "")
 
         ' Records the undo state before m_form's action is changed.
         m_kernel.PushUndoModifyObject(m_form.m_objectwrp, False)
-        m_form.m_Action = "./reception.php"
+        m_form.m_Action = "./" & m_kernel.FileToRelatifPathWeb(dlg.FileName)
         m_form.m_actionType = OBJForm.EActionType.RT_PHP
         m_tabform.RadioURL.Checked = True
         m_tabform.TextAction.Text = m_form.m_Action
@@ -176,7 +185,7 @@ Public Class FormGenerator
             If o.dllname = "LMFFIELD.DLL" Then
                 Dim f As OBJFField = CType( _
                          Manager.GetManageObjectFromName(m_kernel, s), OBJFField)
-                If f.m_OwnerForm = m_form.ObjectName Then
+                If f IsNot Nothing AndAlso f.m_OwnerForm = m_form.ObjectName Then
                     If f.m_type = OBJFField.EFormType.FM_CAPTCHA Or _
                        f.m_type = OBJFField.EFormType.FM_SUBMIT Then
                         ' Captcha and submit fields are never mailed.
@@ -210,11 +219,11 @@ Public Class FormGenerator
     End Function
 
     ''' <summary>
-    ''' Example: it's "ok" becomes it\'s ""ok"".
+    ''' Example: it's "ok" becomes it\'s \"ok\".
     ''' </summary>
     Private Function SQLIfy(ByVal src As String) As String
         src = src.Replace("'", "\'")
-        src = src.Replace("""", """""")
+        src = src.Replace("""", "\""")
         Return src
     End Function
 

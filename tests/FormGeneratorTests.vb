@@ -103,24 +103,28 @@ Public Class FormGeneratorTests
     <Fact>
     Public Sub GenerateWritesReceptionPageAndPointsFormAtIt()
         Ctl("txtConfirmation").Text = Path.Combine(Site, "thanks.page")
-        Dim page As String = Path.Combine(m_kernel.WebPath, "reception.php")
+        Ctl("txtSubject").Text = "Question ""urgente"" d'un client"
+        Ctl("txtErrorMsg").Text = "The ""words"" weren't right."
+        m_kernel.AddObject("unresolved", "LMFFIELD.DLL", Nothing)
+        Dim page As String = Path.Combine(m_kernel.WebPath, "forms", "contact.php")
+        Directory.CreateDirectory(Path.GetDirectoryName(page))
         ClickAnswering("ButGenerate", {page, "Save"})
 
         Dim text As String = File.ReadAllText(page)
         Assert.StartsWith("<?php", text)
         Assert.Contains("recaptcha_check_answer (""6LcExamplePrivateKey"",", text)
-        Assert.Contains("alert('The CAPTCHA wasn\'t entered correctly. Try it again.')", text)
+        Assert.Contains("alert('The \""words\"" weren\'t right.')", text)
         Assert.Contains("$strHeader  = ""From: contact@site.example\n"";", text)
         Assert.Contains("Content-Type: multipart/mixed; boundary=", text)
         Dim posted = text.Split({vbCrLf}, StringSplitOptions.None).Where(Function(l) l.Contains("htmlspecialchars"))
         Assert.Equal({"name", "message"}, posted.Select(Function(l) l.Split(""""c)(1)))
         Assert.Contains("if($_FILES[""attachment""][""name""] != """")", text)
-        Assert.Contains("mail(""contact@site.example"", ""Ceci est un test!"", null, $strHeader);", text)
-        Assert.Contains("header(""Location: thanks.html"");", text)
+        Assert.Contains("mail(""contact@site.example"", ""Question \""urgente\"" d'un client"", null, $strHeader);", text)
+        Assert.Contains("header(""Location: ../thanks.html"");", text)
 
-        Assert.Equal("./reception.php", m_form.m_Action)
+        Assert.Equal("./forms/contact.php", m_form.m_Action)
         Assert.Equal(OBJForm.EActionType.RT_PHP, m_form.m_actionType)
-        Assert.Equal("./reception.php", m_tab.TextAction.Text)
+        Assert.Equal("./forms/contact.php", m_tab.TextAction.Text)
         Assert.True(m_tab.RadioURL.Checked)
         Assert.Equal({m_form.m_objectwrp}, m_kernel.UndoList)
     End Sub
