@@ -52,6 +52,7 @@ Public Class FormGenerator
                 MsgBox("The page must be under the Web folder if you want it to be accessible!")
             End If
         End While
+        Dim receptionPath As String = m_kernel.FileToRelatifPathWeb(dlg.FileName)
 
         Dim fd As Integer
         fd = FreeFile()
@@ -124,8 +125,7 @@ Public Class FormGenerator
             m_kernel.GetExportName(Me.txtConfirmation.Text, coname)
             Dim relpath As String = m_kernel.FileToRelatifPathWeb(coname)
             If relpath <> coname Then
-                relpath = String.Concat(Enumerable.Repeat("../", _
-                          m_kernel.FileToRelatifPathWeb(dlg.FileName).Split("/"c).Length - 1)) & relpath
+                relpath = String.Concat(Enumerable.Repeat("../", receptionPath.Split("/"c).Length - 1)) & relpath
             End If
 
             Print(fd, "    header(""Location: " & relpath & """);" & vbCrLf)
@@ -140,7 +140,7 @@ Public Class FormGenerator
 
         ' Records the undo state before m_form's action is changed.
         m_kernel.PushUndoModifyObject(m_form.m_objectwrp, False)
-        m_form.m_Action = "./" & m_kernel.FileToRelatifPathWeb(dlg.FileName)
+        m_form.m_Action = "./" & receptionPath
         m_form.m_actionType = OBJForm.EActionType.RT_PHP
         m_tabform.RadioURL.Checked = True
         m_tabform.TextAction.Text = m_form.m_Action
