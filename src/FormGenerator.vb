@@ -176,7 +176,7 @@ Public Class FormGenerator
 
         Dim objn As String = m_form.ObjectName
         Dim headerMsg As String = ""
-        Dim attachemntMsg As String = ""
+        Dim attachmentMsg As String = ""
         Dim LstObj() As String
         m_kernel.GetListObjectName(LstObj)
         Dim o As LMHypKernelWrp10.CLMObject
@@ -194,18 +194,18 @@ Public Class FormGenerator
                         ' A file field shows only a placeholder in the HTML part. Its content is
                         ' added as its own part, and only when a file name was uploaded.
                         headerMsg += "    $strHeader .= """ + f.m_Variable + """ . "" =     (see attachment)<BR>"";" & vbCrLf
-                        attachemntMsg += "    if($_FILES[""" + f.m_Variable + """][""name""] != """")" & vbCrLf
-                        attachemntMsg += "    {" & vbCrLf
+                        attachmentMsg += "    if($_FILES[""" + f.m_Variable + """][""name""] != """")" & vbCrLf
+                        attachmentMsg += "    {" & vbCrLf
                         ' CR, LF and double quotes are removed because the name goes inside a
                         ' quoted header parameter.
-                        attachemntMsg += "        $strFilesName = str_replace(array(""\r"", ""\n"", '""'), """", $_FILES[""" + f.m_Variable + """][""name""]);" & vbCrLf
-                        attachemntMsg += "        $strContent = chunk_split(base64_encode(file_get_contents($_FILES[""" + f.m_Variable + """][""tmp_name""])));" & vbCrLf
-                        attachemntMsg += "        $strHeader .= ""--"".$strSid.""\n"";" & vbCrLf
-                        attachemntMsg += "        $strHeader .= ""Content-Type: application/octet-stream; name=\"""".$strFilesName.""\""\n"";" & vbCrLf
-                        attachemntMsg += "        $strHeader .= ""Content-Transfer-Encoding: base64\n"";" & vbCrLf
-                        attachemntMsg += "        $strHeader .= ""Content-Disposition: attachment; filename=\"""".$strFilesName.""\""\n\n"";" & vbCrLf
-                        attachemntMsg += "        $strHeader .= $strContent.""\n\n"";" & vbCrLf
-                        attachemntMsg += "    }" & vbCrLf
+                        attachmentMsg += "        $strFilesName = str_replace(array(""\r"", ""\n"", '""'), """", $_FILES[""" + f.m_Variable + """][""name""]);" & vbCrLf
+                        attachmentMsg += "        $strContent = chunk_split(base64_encode(file_get_contents($_FILES[""" + f.m_Variable + """][""tmp_name""])));" & vbCrLf
+                        attachmentMsg += "        $strHeader .= ""--"".$strSid.""\n"";" & vbCrLf
+                        attachmentMsg += "        $strHeader .= ""Content-Type: application/octet-stream; name=\"""".$strFilesName.""\""\n"";" & vbCrLf
+                        attachmentMsg += "        $strHeader .= ""Content-Transfer-Encoding: base64\n"";" & vbCrLf
+                        attachmentMsg += "        $strHeader .= ""Content-Disposition: attachment; filename=\"""".$strFilesName.""\""\n\n"";" & vbCrLf
+                        attachmentMsg += "        $strHeader .= $strContent.""\n\n"";" & vbCrLf
+                        attachmentMsg += "    }" & vbCrLf
                     Else
                         ' Values are HTML-escaped because this part is text/html.
                         headerMsg += "    $strHeader .= """ + f.m_Variable + """ . "" = "" . htmlspecialchars($_POST[""" + f.m_Variable + """], ENT_QUOTES, ""UTF-8"") . ""<BR>"";" & vbCrLf
@@ -214,7 +214,7 @@ Public Class FormGenerator
             End If
         Next
         ' The blank line ends the HTML part before any attachment parts begin.
-        strbody = headerMsg & "    $strHeader .= ""\n\n"";" & vbCrLf & attachemntMsg
+        strbody = headerMsg & "    $strHeader .= ""\n\n"";" & vbCrLf & attachmentMsg
         Return strbody
     End Function
 
