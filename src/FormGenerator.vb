@@ -93,9 +93,9 @@ Public Class FormGenerator
                 Print(fd, "                                    $_POST[""recaptcha_challenge_field""]," & vbCrLf)
                 Print(fd, "                                    $_POST[""recaptcha_response_field""]);" & vbCrLf)
                 Print(fd, "    if (!$resp->is_valid) {" & vbCrLf)
-                ' SQLIfy escapes single quotes for the JavaScript alert string inside the echoed
+                ' EscapeQuotes escapes single quotes for the JavaScript alert string inside the echoed
                 ' markup, and double quotes for the PHP string.
-                Print(fd, "        echo ""<script type='text/javascript'>alert('" + SQLIfy(Me.txtErrorMsg.Text) + "');window.history.back();</script>"";" & vbCrLf)
+                Print(fd, "        echo ""<script type='text/javascript'>alert('" + EscapeQuotes(Me.txtErrorMsg.Text) + "');window.history.back();</script>"";" & vbCrLf)
                 Print(fd, "        exit;" & vbCrLf)
                 Print(fd, "    }" & vbCrLf & vbCrLf)
             End If
@@ -221,7 +221,7 @@ Public Class FormGenerator
     ''' <summary>
     ''' Example: it's "ok" becomes it\'s \"ok\".
     ''' </summary>
-    Private Function SQLIfy(ByVal src As String) As String
+    Private Function EscapeQuotes(ByVal src As String) As String
         src = src.Replace("'", "\'")
         src = src.Replace("""", "\""")
         Return src
