@@ -39,7 +39,7 @@ Public Class FormGenerator
         Dim res As DialogResult
         ' Shows the save dialog again until the user cancels or picks a path that contains the Web
         ' folder.
-        While 1
+        While True
             res = dlg.ShowDialog(Me)
             If res = Windows.Forms.DialogResult.Cancel Then
                 Exit Sub
@@ -61,7 +61,6 @@ Public Class FormGenerator
         Try
             Print(fd, "<?php" & vbCrLf)
             'Check if captcha use. If yes find the field captcha
-            Dim objn As String = m_form.ObjectName
             Dim ocaptcha As OBJFField = Nothing
             Dim LstObj() As String
             m_kernel.GetListObjectName(LstObj)
@@ -144,9 +143,6 @@ Public Class FormGenerator
         m_form.m_actionType = OBJForm.EActionType.RT_PHP
         m_tabform.RadioURL.Checked = True
         m_tabform.TextAction.Text = m_form.m_Action
-
-        Exit Sub
-
     End Sub
 
     Private Sub butConfirmPage_Click(ByVal sender As Object, _
@@ -170,11 +166,9 @@ Public Class FormGenerator
     End Sub
 
     Private Function BuildBody() As String
-        Dim strbody As String
         Dim Manager As KernManage.CKernelManage = _
                         New KernManage.CKernelManage()
 
-        Dim objn As String = m_form.ObjectName
         Dim headerMsg As String = ""
         Dim attachmentMsg As String = ""
         Dim LstObj() As String
@@ -214,8 +208,7 @@ Public Class FormGenerator
             End If
         Next
         ' The blank line ends the HTML part before any attachment parts begin.
-        strbody = headerMsg & "    $strHeader .= ""\n\n"";" & vbCrLf & attachmentMsg
-        Return strbody
+        Return headerMsg & "    $strHeader .= ""\n\n"";" & vbCrLf & attachmentMsg
     End Function
 
     ''' <summary>
